@@ -4,16 +4,33 @@
 set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+pids=()
+trap 'kill ${pids[@]} 2>/dev/null || true' EXIT
 if [ -z "$DISPLAY" ]; then
   Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
-  xvfb=$!
-  trap 'kill $xvfb' EXIT
+  pids+=($!)
   export DISPLAY=:99
   sleep 2
 fi
+if [ "$(id -u)" = 0 ]; then
+  # The fixed domain name must reach the domain controller stand-in on this machine.
+  grep -q '^127.0.0.1 zalmetix.galvorio-elneren.com$' /etc/hosts || echo '127.0.0.1 zalmetix.galvorio-elneren.com' >> /etc/hosts
+  dotnet build stubs/DomainController -nologo -v q
+fi
+start_domain_controller() {
+  mono stubs/DomainController/bin/Debug/net48/DomainController.exe &
+  pids+=($!)
+  sleep 1
+}
 if [ "$1" = test ]; then
+  export SIMULATED_MACHINE=$(mktemp -d)
+  cp -r stubs/machine/. "$SIMULATED_MACHINE"
+  start_domain_controller
   dotnet test tests
 else
+  export SIMULATED_MACHINE=${SIMULATED_MACHINE:-$HOME/.simulated-machine}
+  [ -d "$SIMULATED_MACHINE" ] || cp -r stubs/machine "$SIMULATED_MACHINE"
   dotnet build src -nologo -v q
+  [ "$(id -u)" != 0 ] || start_domain_controller
   mono src/bin/Debug/net48/AutoDomainJoinTool.exe
 fi

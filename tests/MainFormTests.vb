@@ -32,3 +32,34 @@ Public Class MainFormTests
         End Using
     End Sub
 End Class
+
+Public Class AccountCheckTests
+    <Fact>
+    Sub RightPasswordIsVerified()
+        Using form = OpenMainForm()
+            Find(Of TextBox)(form, "txtUsername").Text = "jsmith"
+            Find(Of TextBox)(form, "txtPassword").Text = "Summer2026!"
+            Assert.Equal({"Domain account verified successfully."}, Click(form, "btnTest"))
+            Assert.Contains("Verifying the domain account...", Find(Of TextBox)(form, "txtLog").Text)
+            Assert.Contains("] Domain account verified successfully.", Find(Of TextBox)(form, "txtLog").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub WrongPasswordFails()
+        Using form = OpenMainForm()
+            Find(Of TextBox)(form, "txtUsername").Text = "jsmith"
+            Find(Of TextBox)(form, "txtPassword").Text = "Summer2025!"
+            Assert.Equal({"Domain account verification failed."}, Click(form, "btnTest"))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub EmptyPasswordWarnsWithoutBinding()
+        Using form = OpenMainForm()
+            Find(Of TextBox)(form, "txtUsername").Text = "jsmith"
+            Assert.Equal({"Please enter the domain, the user name and the password."}, Click(form, "btnTest"))
+            Assert.DoesNotContain("Verifying", Find(Of TextBox)(form, "txtLog").Text)
+        End Using
+    End Sub
+End Class
