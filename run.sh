@@ -4,6 +4,8 @@
 set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# The stand-ins of Windows' commands come first; /usr/sbin/shutdown must never be reached.
+export PATH="$PWD/stubs/bin:$PATH"
 pids=()
 trap 'kill ${pids[@]} 2>/dev/null || true' EXIT
 if [ -z "$DISPLAY" ]; then
@@ -26,11 +28,19 @@ if [ "$1" = test ]; then
   export SIMULATED_MACHINE=$(mktemp -d)
   cp -r stubs/machine/. "$SIMULATED_MACHINE"
   start_domain_controller
-  dotnet test tests
+  unshare -u dotnet test tests
 else
   export SIMULATED_MACHINE=${SIMULATED_MACHINE:-$HOME/.simulated-machine}
   [ -d "$SIMULATED_MACHINE" ] || cp -r stubs/machine "$SIMULATED_MACHINE"
   dotnet build src -nologo -v q
-  [ "$(id -u)" != 0 ] || start_domain_controller
-  mono src/bin/Debug/net48/AutoDomainJoinTool.exe
+  if [ "$(id -u)" != 0 ]; then
+    mono src/bin/Debug/net48/AutoDomainJoinTool.exe; exit
+  fi
+  start_domain_controller
+  # The restart: a name that Rename recorded becomes the computer's name from this start on.
+  if [ -f "$SIMULATED_MACHINE/pending-name" ]; then
+    mv "$SIMULATED_MACHINE/pending-name" "$SIMULATED_MACHINE/name"
+  fi
+  name=$(cat "$SIMULATED_MACHINE/name" 2>/dev/null || hostname)
+  unshare -u sh -c 'printf %s "$1" > /proc/sys/kernel/hostname && mono src/bin/Debug/net48/AutoDomainJoinTool.exe' sh "$name"
 fi

@@ -118,7 +118,7 @@ Public Class MainForm
         ' On this return code the call is repeated with FJoinOptions 1, keeping the join bit and
         ' dropping the create-account bit. The account is then expected to exist already in the
         ' directory.
-        If retVal = &H8B8& Then
+        If retVal = &H8B0& Then
             inParams("FJoinOptions") = 1
             outParams = computerSystem.InvokeMethod("JoinDomainOrWorkgroup", inParams, Nothing)
             retVal = DirectCast(outParams("ReturnValue"), UInt32)

@@ -46,3 +46,34 @@ Module Ui
         Return texts
     End Function
 End Module
+
+''' <summary>
+''' The simulated machine of stubs/machine, in the folder named by SIMULATED_MACHINE. The tests run
+''' in their own UTS namespace (run.sh test), so the host name they set is theirs alone.
+''' </summary>
+Module Machine
+    ReadOnly Folder As String = Environment.GetEnvironmentVariable("SIMULATED_MACHINE")
+
+    Sub Reset(Optional name As String = "OLDPC")
+        If Folder Is Nothing Then Throw New InvalidOperationException("Run the tests with: bash run.sh test")
+        FileIO.FileSystem.CopyDirectory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/machine"), Folder, True)
+        IO.File.Delete(IO.Path.Combine(Folder, "pending-name"))
+        IO.File.WriteAllText("/proc/sys/kernel/hostname", name)
+    End Sub
+
+    Function Read(file As String) As String
+        Return IO.File.ReadAllText(IO.Path.Combine(Folder, file)).Trim()
+    End Function
+
+    Sub Write(file As String, text As String)
+        IO.File.WriteAllText(IO.Path.Combine(Folder, file), text)
+    End Sub
+
+    ''' <summary>Opens MainForm with the user name and password filled in.</summary>
+    Function SignIn(user As String, password As String) As MainForm
+        Dim form = OpenMainForm()
+        Find(Of TextBox)(form, "txtUsername").Text = user
+        Find(Of TextBox)(form, "txtPassword").Text = password
+        Return form
+    End Function
+End Module
