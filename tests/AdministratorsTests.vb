@@ -1,0 +1,33 @@
+Public Class AdministratorsTests
+    <Fact>
+    Sub JoinAddsTheUserThroughNet()
+        Reset("jsmith-2M")
+        Using form = SignIn("jsmith", "Summer2026!")
+            Assert.Equal({"The computer has joined the domain and the account is in the local Administrators group. Restart now?"}, Click(form, "btnRenameAndJoin", DialogResult.No))
+            Assert.Contains("已成功将jsmith 添加到本地管理员组!", Find(Of TextBox)(form, "txtLog").Text)
+            Assert.Equal("Administrator" & vbLf & "ZALMETIX\jsmith", Read("groups/Administrators"))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub JoinAddsAnUnsafeNameThroughAccountManagement()
+        Reset("mary ann-2M")
+        Using form = SignIn("mary ann", "Spring 2026")
+            Click(form, "btnRenameAndJoin", DialogResult.No)
+            Assert.Contains("已成功将 zalmetix.galvorio-elneren.com\mary ann 添加到本地管理员组", Find(Of TextBox)(form, "txtLog").Text)
+            Assert.Equal("Administrator" & vbLf & "ZALMETIX\mary ann", Read("groups/Administrators"))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub AUserThatTheDomainLacksGivesGroupFailed()
+        Reset("jsmith-2M")
+        Using form = SignIn("jsmith", "Summer2026!")
+            ' The account leaves the domain right after the join, before the Administrators step.
+            Dim log = Find(Of TextBox)(form, "txtLog")
+            AddHandler log.TextChanged, Sub() If log.Text.Contains("joined the domain.") Then Write("users", "lwang:Welcome#88")
+            Assert.Equal({"Could not add the account to the local Administrators group."}, Click(form, "btnRenameAndJoin"))
+            Assert.Equal("Administrator", Read("groups/Administrators"))
+        End Using
+    End Sub
+End Class
