@@ -21,11 +21,18 @@ Module Ui
         Return DirectCast(form.Controls.Find(name, True)(0), T)
     End Function
 
-    ''' <summary>
-    ''' Clicks the button and gives each message box it raises the next answer (OK when none is
-    ''' left). Returns the texts of the boxes, in order.
-    ''' </summary>
+    ''' <summary>The Help window that the last Raise closed.</summary>
+    Public LastHelp As Form
+
     Function Click(form As Form, buttonName As String, ParamArray answers() As DialogResult) As List(Of String)
+        Return Raise(Sub() Find(Of Button)(form, buttonName).PerformClick(), answers)
+    End Function
+
+    ''' <summary>
+    ''' Runs the action and gives each message box it raises the next answer (OK when none is
+    ''' left); a Help window it opens is closed. Returns the texts of the boxes and Help windows.
+    ''' </summary>
+    Function Raise(action As Action, ParamArray answers() As DialogResult) As List(Of String)
         Dim texts As New List(Of String)
         Dim left As New Queue(Of DialogResult)(answers)
         Dim answered As New HashSet(Of Form)
@@ -37,11 +44,16 @@ Module Ui
                         texts.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
                         box.DialogResult = If(left.Count > 0, left.Dequeue(), DialogResult.OK)
                         Exit For
+                    ElseIf TypeOf box Is Help AndAlso answered.Add(box) Then
+                        texts.Add(box.Text & vbLf & Find(Of Label)(box, "label1").Text & vbLf & Find(Of Label)(box, "label11").Text)
+                        LastHelp = box
+                        box.Close()
+                        Exit For
                     End If
                 Next
             End Sub
         timer.Start()
-        Find(Of Button)(form, buttonName).PerformClick()
+        action()
         timer.Stop()
         Return texts
     End Function
