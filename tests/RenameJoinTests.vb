@@ -77,4 +77,14 @@ Public Class DoMainApiTests
         Assert.True(DoMainApi.SetDomainMembership("zalmetix.galvorio-elneren.com", "lwang", "Welcome#88", err))
         Assert.Equal("The machine is already joined to the domain", err)
     End Sub
+
+    <Fact>
+    Sub JoinDomainThenUnJoinDomainToAWorkgroup()
+        Reset("lwang-2M")
+        Assert.True(DoMainApi.JoinDomain("zalmetix.galvorio-elneren.com", "lwang", "Welcome#88"))
+        Assert.Equal("zalmetix.galvorio-elneren.com", Read("domain"))
+        Assert.True(DoMainApi.UnJoinDomain("HOME", "lwang", "Welcome#88"))
+        Assert.Equal("HOME", Read("domain"))
+        Assert.False(DoMainApi.UnJoinDomain("HOME", "lwang", "Welcome#88"))
+    End Sub
 End Class
