@@ -32,7 +32,7 @@ if [ "$1" = test ]; then
 else
   export SIMULATED_MACHINE=${SIMULATED_MACHINE:-$HOME/.simulated-machine}
   [ -d "$SIMULATED_MACHINE" ] || cp -r stubs/machine "$SIMULATED_MACHINE"
-  dotnet build src -nologo -v q
+  [ ! -w src ] || dotnet build src -nologo -v q
   if [ "$(id -u)" != 0 ]; then
     mono src/bin/Debug/net48/AutoDomainJoinTool.exe; exit
   fi
