@@ -1,15 +1,5 @@
 Public Class AdministratorsTests
     <Fact>
-    Sub JoinAddsTheUserThroughNet()
-        Reset("jsmith-2M")
-        Using form = SignIn("jsmith", "Summer2026!")
-            Assert.Equal({"The computer has joined the domain and the account is in the local Administrators group. Restart now?"}, Click(form, "btnRenameAndJoin", DialogResult.No))
-            Assert.Contains("已成功将jsmith 添加到本地管理员组!", Find(Of TextBox)(form, "txtLog").Text)
-            Assert.Equal("Administrator" & vbLf & "ZALMETIX\jsmith", Read("groups/Administrators"))
-        End Using
-    End Sub
-
-    <Fact>
     Sub JoinAddsAnUnsafeNameThroughAccountManagement()
         Reset("mary ann-2M")
         Using form = SignIn("mary ann", "Spring 2026")

@@ -20,15 +20,17 @@ End Class
 
 Public Class JoinTests
     <Fact>
-    Sub JoinJoinsTheDomain()
+    Sub JoinJoinsTheDomainAndAddsTheUserThroughNet()
         Reset("jsmith-2M")
         Using form = SignIn("jsmith", "Summer2026!")
-            Click(form, "btnRenameAndJoin", DialogResult.No)
+            Assert.Equal({"The computer has joined the domain and the account is in the local Administrators group. Restart now?"}, Click(form, "btnRenameAndJoin", DialogResult.No))
             Dim log = Find(Of TextBox)(form, "txtLog").Text
             Assert.Contains("Joining computer jsmith-2M to the domain zalmetix.galvorio-elneren.com...", log)
             Assert.Contains("4: joined the domain.", log)
+            Assert.Contains("已成功将jsmith 添加到本地管理员组!", log)
             Assert.Equal("zalmetix.galvorio-elneren.com", Read("domain"))
             Assert.Equal("jsmith-2M", Read("computers"))
+            Assert.Equal("Administrator" & vbLf & "ZALMETIX\jsmith", Read("groups/Administrators"))
         End Using
         Using form = OpenMainForm()
             Assert.Contains("Current domain: zalmetix.galvorio-elneren.com", Find(Of TextBox)(form, "txtLog").Text)
