@@ -1,6 +1,6 @@
 ' Stand-in for the domain's Active Directory domain controller: a small LDAP server on 127.0.0.1:389
 ' for the three operations that Mono's LDAP client sends (simple bind, search, unbind). It answers
-' from the simulated domain's files in the folder named by SIMULATED_MACHINE: "domain-name" (DNS name
+' from the simulated domain's files (stubs/StandIns/SimulatedMachine.vb): "domain-name" (DNS name
 ' and NetBIOS name) and "users" (one "name:password" a line).
 Imports System.Net
 Imports System.Net.Sockets
@@ -8,8 +8,6 @@ Imports System.Text
 Imports System.Threading
 
 Module DomainController
-    Private ReadOnly Folder As String = Environment.GetEnvironmentVariable("SIMULATED_MACHINE")
-
     Sub Main()
         Dim listener As New TcpListener(IPAddress.Loopback, 389)
         listener.Start()
@@ -87,26 +85,9 @@ Module DomainController
         Return Encode(&H30, Encode(&H2, BitConverter.GetBytes(messageId).Reverse().ToArray()), Encode(tag, Encode(&HA, {code}), Str(""), Str("")))
     End Function
 
-    ''' <summary>The domain's users, name to password.</summary>
-    Private Function Users() As Dictionary(Of String, String)
-        Dim table As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
-        For Each line In File.ReadAllLines(Path.Combine(Folder, "users"))
-            Dim colon = line.IndexOf(":"c)
-            If colon > 0 Then table(line.Substring(0, colon)) = line.Substring(colon + 1)
-        Next
-        Return table
-    End Function
-
-    Private Function DomainNames() As String()
-        Return File.ReadAllText(Path.Combine(Folder, "domain-name")).Split({" "c, ControlChars.Lf, ControlChars.Cr}, StringSplitOptions.RemoveEmptyEntries)
-    End Function
-
     ''' <summary>A simple bind named "DOMAIN\user", with DOMAIN the DNS or NetBIOS name.</summary>
     Private Function Bind(name As String, password As String) As Boolean
-        Dim slash = name.IndexOf("\"c)
-        If slash < 0 OrElse Not DomainNames().Contains(name.Substring(0, slash), StringComparer.OrdinalIgnoreCase) Then Return False
-        Dim known As String = Nothing
-        Return Users().TryGetValue(name.Substring(slash + 1), known) AndAlso known = password
+        Return name.Contains("\"c) AndAlso SimulatedMachine.CheckPassword(name, password)
     End Function
 
     Private Sub Serve(client As TcpClient)
@@ -139,8 +120,8 @@ Module DomainController
                         If bound AndAlso filter.Tag = &HA3 Then
                             Dim pair = filter.Children()
                             Dim user = pair(1).Text()
-                            If pair(0).Text().Equals("sAMAccountName", StringComparison.OrdinalIgnoreCase) AndAlso Users().ContainsKey(user) Then
-                                Dim dn = "CN=" & user & ",CN=Users," & String.Join(",", DomainNames()(0).Split("."c).Select(Function(p) "DC=" & p))
+                            If pair(0).Text().Equals("sAMAccountName", StringComparison.OrdinalIgnoreCase) AndAlso SimulatedMachine.PasswordOf(user) IsNot Nothing Then
+                                Dim dn = "CN=" & user & ",CN=Users," & String.Join(",", SimulatedMachine.DnsName().Split("."c).Select(Function(p) "DC=" & p))
                                 Dim attributes = Encode(&H30, Encode(&H30, Str("sAMAccountName"), Encode(&H31, Str(user))))
                                 found.AddRange(Encode(&H30, Encode(&H2, BitConverter.GetBytes(id).Reverse().ToArray()), Encode(&H64, Str(dn), attributes)))
                             End If

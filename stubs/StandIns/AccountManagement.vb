@@ -39,12 +39,12 @@ Namespace System.DirectoryServices.AccountManagement
             Me.password = password
         End Sub
 
-        ''' <summary>The domain's accounts, as "name:password" lines; only for a domain context whose credentials hold.</summary>
-        Friend Function DomainUsers() As List(Of String)
+        ''' <summary>The domain's users; only for a domain context whose credentials hold.</summary>
+        Friend Function DomainUsers() As List(Of KeyValuePair(Of String, String))
             If ContextType <> ContextType.Domain OrElse Not SimulatedMachine.IsDomain(name) OrElse Not SimulatedMachine.CheckPassword(userName, password) Then
                 Throw New AuthenticationException("The server could not be contacted, or the user name or password is incorrect.")
             End If
-            Return SimulatedMachine.Lines("users")
+            Return SimulatedMachine.Users()
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -59,7 +59,7 @@ Namespace System.DirectoryServices.AccountManagement
         Public Shared Function FindByIdentity(context As PrincipalContext, identityType As IdentityType, identityValue As String) As UserPrincipal
             Dim users = context.DomainUsers()
             For i = 0 To users.Count - 1
-                Dim user As New UserPrincipal With {.Name = users(i).Substring(0, users(i).IndexOf(":"c)), .Sid = New SecurityIdentifier("S-1-5-21-1-2-3-" & (1100 + i))}
+                Dim user As New UserPrincipal With {.Name = users(i).Key, .Sid = New SecurityIdentifier("S-1-5-21-1-2-3-" & (1100 + i))}
                 If (identityType = IdentityType.SamAccountName AndAlso String.Equals(user.Name, identityValue, StringComparison.OrdinalIgnoreCase)) OrElse
                    (identityType = IdentityType.Sid AndAlso user.Sid.Value = identityValue) Then Return user
             Next

@@ -46,13 +46,14 @@ Friend Module SimulatedMachine
         Return user
     End Function
 
+    ''' <summary>The domain's users, name and password, in the order of the users file ("name:password" a line).</summary>
+    Function Users() As List(Of KeyValuePair(Of String, String))
+        Return Lines("users").Where(Function(l) l.IndexOf(":"c) > 0).Select(Function(l) New KeyValuePair(Of String, String)(l.Substring(0, l.IndexOf(":"c)), l.Substring(l.IndexOf(":"c) + 1))).ToList()
+    End Function
+
     ''' <summary>The password of a domain user, or Nothing when the domain has no such user.</summary>
     Function PasswordOf(account As String) As String
-        For Each line In Lines("users")
-            Dim colon = line.IndexOf(":"c)
-            If colon > 0 AndAlso String.Equals(line.Substring(0, colon), account, StringComparison.OrdinalIgnoreCase) Then Return line.Substring(colon + 1)
-        Next
-        Return Nothing
+        Return Users().FirstOrDefault(Function(u) String.Equals(u.Key, account, StringComparison.OrdinalIgnoreCase)).Value
     End Function
 
     Function CheckPassword(user As String, password As String) As Boolean
