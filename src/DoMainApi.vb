@@ -106,11 +106,13 @@ Public Class DoMainApi
         Try
 
             Dim searcher As New ManagementObjectSearcher("select * from Win32_ComputerSystem")
+            Dim results As ManagementObjectCollection = Nothing
             Dim envs As ManagementObjectCollection.ManagementObjectEnumerator = Nothing
             Dim env As ManagementObject
 
             Try
-                envs = searcher.Get.GetEnumerator
+                results = searcher.Get
+                envs = results.GetEnumerator
 
                 Do While envs.MoveNext
                     env = CType(envs.Current, ManagementObject)
@@ -120,10 +122,14 @@ Public Class DoMainApi
                 Loop
 
             Finally
-                ' envs stays Nothing if searcher.Get throws, so it is checked before Dispose.
+                ' results and envs stay Nothing if searcher.Get throws, so they are checked before Dispose.
                 If Not envs Is Nothing Then
                     envs.Dispose()
                 End If
+                If Not results Is Nothing Then
+                    results.Dispose()
+                End If
+                searcher.Dispose()
             End Try
 
             Return False

@@ -49,7 +49,7 @@ Public Module LanguageHelper
     End Function
 
     Sub SetLanguage()
-        Thread.CurrentThread.CurrentUICulture = CultureInfo.CurrentUICulture
+        Thread.CurrentThread.CurrentUICulture = currentCulture
     End Sub
 
 

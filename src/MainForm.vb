@@ -8,10 +8,8 @@ Public Class MainForm
 
     Public LastTwoCharsOfSerialNumber As String = ""
     Public Shared Function GetLastTwoCharsOfSerialNumber() As String
-        ' Mid starts at Length - 2 + 1, so a serial "ABC123" gives start 5 and "23". A trimmed
-        ' serial shorter than two characters makes the start below 1, which Mid rejects with an
-        ' exception.
-        Return Mid(m_Shellwait.SerialNumber().Trim, m_Shellwait.SerialNumber.Trim.Length - 2 + 1, 2).Trim
+        ' A serial "ABC123" gives "23"; a trimmed serial shorter than two characters is taken whole.
+        Return Strings.Right(m_Shellwait.SerialNumber().Trim, 2).Trim
     End Function
 
     Public Sub New()
@@ -263,7 +261,7 @@ Public Class MainForm
             If isInDomain = False Then
                 LogMessage(String.Format(LanguageHelper.GetString("JoinStart"), computerName, domain))
 
-                Dim result = JoinDomain(txtDomain.Text, txtUsername.Text, txtPassword.Text, computerName)
+                Dim result = JoinDomain(txtDomain.Text, username, txtPassword.Text, computerName)
 
                 ' Both 4 (joined) and 5 (already connected) continue to the administrator-group
                 ' step.
@@ -271,7 +269,7 @@ Public Class MainForm
                     '4： Success; 5： 已连接到另一个工作站或域
                     LogMessage($"{result}{LanguageHelper.GetString("NoticeJoinSuccess")}")
                     '加入域成功后执行加入管理员组命令：
-                    If AddUserToLocalAdminGroup(txtDomain.Text, txtUsername.Text, txtPassword.Text) Then
+                    If AddUserToLocalAdminGroup(txtDomain.Text, username, txtPassword.Text) Then
                         LogMessage(LanguageHelper.GetString("joinGroupSucess"))
                         Dim dr = MessageBox.Show(LanguageHelper.GetString("ActionSuccess"), LanguageHelper.GetString("Success"), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                         If dr = DialogResult.Yes Then
@@ -362,10 +360,12 @@ Public Class MainForm
         If IsSafeAccountName(username) Then
             m_Shellwait.ShellWait("net localgroup Administrators ZALMETIX\" & username & " /add", AppWinStyle.Hide)
             System.Threading.Thread.Sleep(1000)
-            ' findstr prints every line that contains the name as a substring. Any non-empty
-            ' output is taken as membership.
+            ' findstr prints every line that contains the name as a substring; only a line that is
+            ' exactly ZALMETIX\name is taken as membership.
             Dim res = m_Shellwait.RunCmd("net localgroup Administrators | findstr " & username)
-            res_ = res.Trim
+            For Each line As String In res.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                If String.Equals(line.Trim, "ZALMETIX\" & username, StringComparison.OrdinalIgnoreCase) Then res_ = line.Trim
+            Next
         End If
         '将 用户name 添加到本地管理员组:
         If String.IsNullOrEmpty(res_) = False Then
@@ -552,6 +552,7 @@ Public Class MainForm
             If helpForm.ShowDialog() = DialogResult.OK Then
                 Me.Show()
             End If
+            helpForm.Dispose()
         Catch ex As Exception
         End Try
     End Sub

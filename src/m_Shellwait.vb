@@ -20,6 +20,8 @@ Module m_Shellwait
                 For Each mObj As ManagementObject In mOctg
                     returnString = mObj("SerialNumber").ToString()
                 Next
+                mOctg.Dispose()
+                mgmtSearcher.Dispose()
             Catch
                 returnString = "NA"
             End Try
@@ -52,9 +54,12 @@ Module m_Shellwait
             .CreateNoWindow = True
         End With
         Dim p As Process = Process.Start(psi)
+        ' Standard error is read while standard output is, so a child that fills one pipe never waits.
+        Dim errRead = p.StandardError.ReadToEndAsync()
         Dim output As String = p.StandardOutput.ReadToEnd()
-        Dim err As String = p.StandardError.ReadToEnd()
+        Dim err As String = errRead.Result
         p.WaitForExit()
+        p.Dispose()
         ' Standard output wins. Error text is returned only when standard output is empty.
         If output.Length <> 0 Then
             Return output

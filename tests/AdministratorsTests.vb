@@ -20,4 +20,12 @@ Public Class AdministratorsTests
             Assert.Equal("Administrator", Read("groups/Administrators"))
         End Using
     End Sub
+
+    <Fact>
+    Sub ACommandThatWritesMuchToStandardErrorEnds()
+        Dim runCmd = GetType(MainForm).Assembly.GetType("AutoDomainJoinTool.m_Shellwait").GetMethod("RunCmd")
+        Dim run = Threading.Tasks.Task.Run(Function() CStr(runCmd.Invoke(Nothing, {"seq 100000 1>&2"})))
+        Assert.True(run.Wait(20000))
+        Assert.EndsWith(vbLf & "100000", run.Result.TrimEnd())
+    End Sub
 End Class

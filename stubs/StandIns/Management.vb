@@ -181,6 +181,9 @@ Namespace System.Management
         Public Function [Get]() As ManagementObjectCollection
             Return New ManagementObjectCollection(New ManagementObject(className))
         End Function
+
+        Public Sub Dispose()
+        End Sub
     End Class
 
     Public Class ManagementObjectCollection
@@ -199,6 +202,9 @@ Namespace System.Management
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetEnumerator()
         End Function
+
+        Public Sub Dispose()
+        End Sub
 
         Public Class ManagementObjectEnumerator
             Implements IEnumerator, IDisposable
