@@ -36,9 +36,7 @@ End Class
 Public Class AccountCheckTests
     <Fact>
     Sub RightPasswordIsVerified()
-        Using form = OpenMainForm()
-            Find(Of TextBox)(form, "txtUsername").Text = "jsmith"
-            Find(Of TextBox)(form, "txtPassword").Text = "Summer2026!"
+        Using form = SignIn("jsmith", "Summer2026!")
             Assert.Equal({"Domain account verified successfully."}, Click(form, "btnTest"))
             Assert.Contains("Verifying the domain account...", Find(Of TextBox)(form, "txtLog").Text)
             Assert.Contains("] Domain account verified successfully.", Find(Of TextBox)(form, "txtLog").Text)
@@ -47,17 +45,14 @@ Public Class AccountCheckTests
 
     <Fact>
     Sub WrongPasswordFails()
-        Using form = OpenMainForm()
-            Find(Of TextBox)(form, "txtUsername").Text = "jsmith"
-            Find(Of TextBox)(form, "txtPassword").Text = "Summer2025!"
+        Using form = SignIn("jsmith", "Summer2025!")
             Assert.Equal({"Domain account verification failed."}, Click(form, "btnTest"))
         End Using
     End Sub
 
     <Fact>
     Sub EmptyPasswordWarnsWithoutBinding()
-        Using form = OpenMainForm()
-            Find(Of TextBox)(form, "txtUsername").Text = "jsmith"
+        Using form = SignIn("jsmith", "")
             Assert.Equal({"Please enter the domain, the user name and the password."}, Click(form, "btnTest"))
             Assert.DoesNotContain("Verifying", Find(Of TextBox)(form, "txtLog").Text)
         End Using
