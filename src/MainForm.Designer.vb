@@ -201,7 +201,7 @@ Partial Class MainForm
         Me.renameBtn.ForeColor = System.Drawing.Color.White
         Me.renameBtn.Name = "renameBtn"
         Me.renameBtn.UseVisualStyleBackColor = False
-        AddHandler Me.renameBtn.Click, New System.EventHandler(AddressOf Me.button2_Click)
+        AddHandler Me.renameBtn.Click, New System.EventHandler(AddressOf Me.renameBtn_Click)
         '
         'panelFooter
         '

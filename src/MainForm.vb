@@ -84,7 +84,7 @@ Public Class MainForm
         End Try
     End Sub
     ''' <summary>
-    ''' Join To Domain-Old
+    ''' Join To Domain
     ''' 加入域
     ''' </summary>
     ''' <param name="domain"></param>
@@ -300,13 +300,13 @@ Public Class MainForm
         End Try
     End Sub
     ''' <summary>
-    ''' 更改计算机名称-old
+    ''' 更改计算机名称
     ''' </summary>
     ''' <param name="newName"></param>
     ''' <returns>0： 失败
     '''1： 成功 
     '''2: 需要重启</returns>
-    Public Function RenameComputer2(newName As String) As Integer
+    Public Function RenameComputer(newName As String) As Integer
         Try
             ' 如果新名称与当前计算机名相同，则不执行任何操作
             'Make sure to reboot after calling this method before performing a join operation.
@@ -451,7 +451,7 @@ Public Class MainForm
         End Try
     End Function
 
-    Private Sub button2_Click(sender As Object, e As EventArgs)
+    Private Sub renameBtn_Click(sender As Object, e As EventArgs)
         ' 更改计算机名称
         Try
             Me.Cursor = Cursors.WaitCursor
@@ -468,8 +468,8 @@ Public Class MainForm
 
             Dim isInDomain As Boolean = DoMainApi.IsInDomain(domain)
             If isInDomain = False Then
-                Dim result_Rename = RenameComputer2(computerName)
-                If result_Rename = 1 Then
+                Dim renameResult = RenameComputer(computerName)
+                If renameResult = 1 Then
                     '1： 成功 
                     LogMessage(LanguageHelper.GetString("RenameSuccessMessage"))
                     Dim dr = MessageBox.Show(LanguageHelper.GetString("RenameSuccessBox"), LanguageHelper.GetString("Success"), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -478,7 +478,7 @@ Public Class MainForm
                         ' is acceptable here.
                         btnRenameAndJoin_Click(Nothing, Nothing)
                     End If
-                ElseIf result_Rename > 1 Then
+                ElseIf renameResult > 1 Then
 
                     LogMessage(LanguageHelper.GetString("RenameSuccessMessage2"))
                     Dim dr = MessageBox.Show(LanguageHelper.GetString("RenameSuccessBox2"), LanguageHelper.GetString("Success"), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
