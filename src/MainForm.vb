@@ -54,7 +54,7 @@ Public Class MainForm
             ' The button stays disabled until the Finally block runs. This blocks a second check
             ' while the LDAP call holds the UI thread.
             Me.Cursor = Cursors.WaitCursor
-            btnTest.Enabled() = False
+            btnTest.Enabled = False
             Dim domain As String = txtDomain.Text.Trim()
             Dim username As String = txtUsername.Text.Trim()
             Dim password As String = txtPassword.Text
@@ -80,7 +80,7 @@ Public Class MainForm
             MessageBox.Show(LanguageHelper.GetString("CredentiaVerificationFailed"), LanguageHelper.GetString("DomainJoinTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Me.Cursor = Cursors.Default
-            btnTest.Enabled() = True
+            btnTest.Enabled = True
         End Try
     End Sub
     ''' <summary>
@@ -235,7 +235,7 @@ Public Class MainForm
     ''' </summary>
     Private Sub txtUsername_TextChanged(sender As Object, e As EventArgs)
         ' 更改用户名时，更新计算机名称
-        txtComputerName.Text = txtUsername.Text() & "-" & LastTwoCharsOfSerialNumber
+        txtComputerName.Text = txtUsername.Text & "-" & LastTwoCharsOfSerialNumber
 
     End Sub
 
@@ -455,7 +455,7 @@ Public Class MainForm
         ' 更改计算机名称
         Try
             Me.Cursor = Cursors.WaitCursor
-            renameBtn.Enabled() = False
+            renameBtn.Enabled = False
             Dim domain As String = txtDomain.Text.Trim()
             Dim username As String = txtUsername.Text.Trim()
             Dim password As String = txtPassword.Text
@@ -504,7 +504,7 @@ Public Class MainForm
         Finally
 
             Me.Cursor = Cursors.Default
-            renameBtn.Enabled() = True
+            renameBtn.Enabled = True
         End Try
     End Sub
 
@@ -514,7 +514,7 @@ Public Class MainForm
     Private Sub languageBtn_Click(sender As Object, e As EventArgs)
         Try
 
-            Me.Cursor() = Cursors.WaitCursor
+            Me.Cursor = Cursors.WaitCursor
             languageBtn.Enabled = False
             LanguageHelper.ChangeCultureInfo()
 
