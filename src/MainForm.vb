@@ -540,12 +540,11 @@ Public Class MainForm
 
     Private Sub MainForm_HelpButtonClicked(sender As Object, e As ComponentModel.CancelEventArgs)
         Try
-            Dim hld As New IntPtr(0)
             ' The window is found by its title. An open help window is brought forward instead of
             ' opening a second one.
-            hld = FindWindow(vbNullString, "使用说明")
+            Dim hld = FindWindow(vbNullString, "使用说明")
             If hld <> IntPtr.Zero Then
-                Dim num = BringWindowToTop(hld)
+                BringWindowToTop(hld)
                 Return
             End If
             Dim helpForm As New Help()

@@ -72,7 +72,6 @@ Module m_Shellwait
     Public Function OsIsExist(strOsVer As String) As Boolean
         Dim WMIInst As Object
         Dim InstSet As Object
-        Dim retValue As Boolean
 
         WMIInst = GetObject("winmgmts:\\.\root\CIMV2")
         ' Backslashes are doubled before quotes are escaped, so the backslash added for a quote is
@@ -81,8 +80,7 @@ Module m_Shellwait
         ' This is a substring match on Caption, so "Windows 10" matches any caption containing
         ' that text.
         InstSet = WMIInst.ExecQuery("SELECT * FROM Win32_OperatingSystem Where Caption Like '%" & safeOsVer & "%'")
-        retValue = (InstSet.Count > 0)
-        Return retValue
+        Return InstSet.Count > 0
     End Function
 
     Public Sub genConfigFile()
