@@ -41,9 +41,9 @@ Public Class MainForm
         ' This is read once at load. Later username edits reuse the cached suffix.
         LastTwoCharsOfSerialNumber = GetLastTwoCharsOfSerialNumber()
         LogMessage(String.Format(LanguageHelper.GetString("CurrentName"), System.Environment.MachineName))
-        Dim idd = IsDomainJoined()
-        If idd.Joined = True Then
-            LogMessage(String.Format(LanguageHelper.GetString("CurrentDomain"), idd.Domain))
+        Dim currentDomain = IsDomainJoined()
+        If currentDomain.Joined = True Then
+            LogMessage(String.Format(LanguageHelper.GetString("CurrentDomain"), currentDomain.Domain))
         End If
         LogMessage(LanguageHelper.GetString("order"))
     End Sub
@@ -354,9 +354,9 @@ Public Class MainForm
     Private Function AddUserToLocalAdminGroup(domain As String, username As String, pwd As String) As Boolean
         ' The call blocks the UI thread for three seconds before anything is attempted.
         System.Threading.Thread.Sleep(3000)  ' 暂停3秒钟
-        Dim res_ As String = ""
+        Dim memberLine As String = ""
         ' The name is checked before it is pasted into a shell command line. Names that fail the
-        ' check skip the command, leave res_ empty, and go to the fallbacks.
+        ' check skip the command, leave memberLine empty, and go to the fallbacks.
         If IsSafeAccountName(username) Then
             m_Shellwait.ShellWait("net localgroup Administrators ZALMETIX\" & username & " /add", AppWinStyle.Hide)
             System.Threading.Thread.Sleep(1000)
@@ -364,11 +364,11 @@ Public Class MainForm
             ' exactly ZALMETIX\name is taken as membership.
             Dim res = m_Shellwait.RunCmd("net localgroup Administrators | findstr " & username)
             For Each line As String In res.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
-                If String.Equals(line.Trim, "ZALMETIX\" & username, StringComparison.OrdinalIgnoreCase) Then res_ = line.Trim
+                If String.Equals(line.Trim, "ZALMETIX\" & username, StringComparison.OrdinalIgnoreCase) Then memberLine = line.Trim
             Next
         End If
         '将 用户name 添加到本地管理员组:
-        If String.IsNullOrEmpty(res_) = False Then
+        If String.IsNullOrEmpty(memberLine) = False Then
             LogMessage("已成功将" & username & " 添加到本地管理员组!")
             Return True
         Else
@@ -542,9 +542,9 @@ Public Class MainForm
         Try
             ' The window is found by its title. An open help window is brought forward instead of
             ' opening a second one.
-            Dim hld = FindWindow(vbNullString, "使用说明")
-            If hld <> IntPtr.Zero Then
-                BringWindowToTop(hld)
+            Dim helpWindow = FindWindow(vbNullString, "使用说明")
+            If helpWindow <> IntPtr.Zero Then
+                BringWindowToTop(helpWindow)
                 Return
             End If
             Dim helpForm As New Help()

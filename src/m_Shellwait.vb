@@ -15,12 +15,12 @@ Module m_Shellwait
             Dim returnString As String = String.Empty
             Try
                 Dim mgmtSearcher As New ManagementObjectSearcher("SELECT * FROM Win32_BIOS")
-                Dim mOctg As ManagementObjectCollection
-                mOctg = mgmtSearcher.Get()
-                For Each mObj As ManagementObject In mOctg
+                Dim mgmtObjects As ManagementObjectCollection
+                mgmtObjects = mgmtSearcher.Get()
+                For Each mObj As ManagementObject In mgmtObjects
                     returnString = mObj("SerialNumber").ToString()
                 Next
-                mOctg.Dispose()
+                mgmtObjects.Dispose()
                 mgmtSearcher.Dispose()
             Catch
                 returnString = "NA"
