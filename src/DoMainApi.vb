@@ -155,9 +155,8 @@ Public Class DoMainApi
         Dim WshNetwork = CreateObject("WScript.Network")
         Dim strComputer As String = WshNetwork.ComputerName
         Dim objcomputer = GetObject("winmgmts:{impersonationLevel=Impersonate}!\\" & strComputer & "\root\cimv2:Win32_ComputerSystem.Name='" & strComputer & "'")
-        ' Option 4 is NETSETUP_ACCT_DELETE, which disables the computer account in the domain
-        ' while leaving.
-        Dim unjoinResult As Integer = objcomputer.UnJoinDomainOrWorkGroup(password, username, 4)
+        ' NETSETUP_ACCT_DELETE disables the computer account in the domain while leaving.
+        Dim unjoinResult As Integer = objcomputer.UnJoinDomainOrWorkGroup(password, username, JoinOptions.NETSETUP_ACCT_DELETE)
         If unjoinResult = 0 Then
             ' Join the given workgroup
             Dim JoinWorkgroup As Integer = objcomputer.JoinDomainOrWorkGroup(workgroup, Nothing, Nothing, Nothing, Nothing)
